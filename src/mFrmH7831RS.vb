@@ -20,6 +20,10 @@ Partial Public Class mFrmH7831RS
 #Region "-共通項目-------------------------------------------------------------------------------------------------------------"
 
 #Region "-データ項目-----------------------------------------------------------------------------------------------------------"
+    Private mcnnMate As New OracleConnection
+    '選択されたステータス（subステータス_範囲）
+    Private mudtSTATUS_SET() As Integer
+    Private mintSTATUS_Free_MAX As Integer
 
 #End Region
 
