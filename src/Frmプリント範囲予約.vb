@@ -376,7 +376,6 @@ Namespace Global.Frmプリント範囲予約
             Dim btnClose As New Button With {.Text = "閉じる", .Dock = DockStyle.Bottom, .DialogResult = DialogResult.OK}
             Controls.Add(lstStatus)
             Controls.Add(btnClose)
-            AcceptButton = btnClose
         End Sub
 
         Public Sub subStatus_Set(ByVal objCommDB As clsCommDB.clsCommDB)

@@ -376,6 +376,8 @@ Partial Public Class mFrmH7831RS
             ' which saves the settings and ends the application loop.
             .ShowDialog()
 
+            ' Mono ignores Close on a disabled form, so the launcher is enabled before it closes.
+            Me.Enabled = True
             Me.Close()
         End With
 
