@@ -83,7 +83,7 @@ Friend Class TestProgram
         Dim thrProgram As New Thread(AddressOf mFrmH7831RS.Main)
         thrProgram.SetApartmentState(ApartmentState.STA)
         thrProgram.Start()
-        Assert.True(thrProgram.Join(TimeSpan.FromSeconds(90)), "the program did not end")
+        Assert.True(thrProgram.Join(TimeSpan.FromSeconds(30)), "the program did not end")
         If expFailed IsNot Nothing Then ExceptionDispatchInfo.Capture(expFailed).Throw()
     End Sub
 
