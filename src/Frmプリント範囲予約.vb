@@ -308,32 +308,17 @@ Namespace Global.Frmプリント範囲予約
 
         ''' <summary>旅行会社の名称・支店名・電話番号。無ければ False。</summary>
         Public Function FncRyokou_NST_Get(ByVal lngCD As Long, ByRef strNM As String, ByRef strSITEN As String, ByRef strTEL As String) As Boolean
-            Dim drwMaster As DataRow = FncMaster_Row("SELECT RYOKOU_NM, SITEN_NM, TEL FROM RYOKOU WHERE RYOKOU = :CD", lngCD)
-            If drwMaster Is Nothing Then Return False
-            strNM = CStr(drwMaster("RYOKOU_NM"))
-            strSITEN = CStr(drwMaster("SITEN_NM"))
-            strTEL = CStr(drwMaster("TEL"))
-            Return True
+            Return FncNST_Get("SELECT RYOKOU_NM, SITEN_NM, TEL FROM RYOKOU WHERE RYOKOU = :CD", lngCD, strNM, strSITEN, strTEL)
         End Function
 
         ''' <summary>手配会社の名称・支店名・電話番号。無ければ False。</summary>
         Public Function FncTehai_NST_Get(ByVal lngCD As Long, ByRef strNM As String, ByRef strSITEN As String, ByRef strTEL As String) As Boolean
-            Dim drwMaster As DataRow = FncMaster_Row("SELECT TEHAI_NM, SITEN_NM, TEL FROM TEHAI WHERE TEHAI = :CD", lngCD)
-            If drwMaster Is Nothing Then Return False
-            strNM = CStr(drwMaster("TEHAI_NM"))
-            strSITEN = CStr(drwMaster("SITEN_NM"))
-            strTEL = CStr(drwMaster("TEL"))
-            Return True
+            Return FncNST_Get("SELECT TEHAI_NM, SITEN_NM, TEL FROM TEHAI WHERE TEHAI = :CD", lngCD, strNM, strSITEN, strTEL)
         End Function
 
         ''' <summary>案内の名称・支店名・電話番号。無ければ False。</summary>
         Public Function FncAnnai_NST_Get(ByVal intCD As Integer, ByRef strNM As String, ByRef strSITEN As String, ByRef strTEL As String) As Boolean
-            Dim drwMaster As DataRow = FncMaster_Row("SELECT ANNAI_NM, SITEN_NM, TEL FROM ANNAI WHERE ANNAI = :CD", intCD)
-            If drwMaster Is Nothing Then Return False
-            strNM = CStr(drwMaster("ANNAI_NM"))
-            strSITEN = CStr(drwMaster("SITEN_NM"))
-            strTEL = CStr(drwMaster("TEL"))
-            Return True
+            Return FncNST_Get("SELECT ANNAI_NM, SITEN_NM, TEL FROM ANNAI WHERE ANNAI = :CD", intCD, strNM, strSITEN, strTEL)
         End Function
 
         ''' <summary>添乗員の名称・電話番号。無ければ False。</summary>
@@ -342,6 +327,16 @@ Namespace Global.Frmプリント範囲予約
             If drwMaster Is Nothing Then Return False
             strNM = CStr(drwMaster("TENJYO_NM"))
             strTEL = CStr(drwMaster("TEL"))
+            Return True
+        End Function
+
+        ''' <summary>名称・支店名・電話番号の順に選ぶ SQL でマスターを引く。無ければ False。</summary>
+        Private Function FncNST_Get(ByVal strSQL As String, ByVal lngCD As Long, ByRef strNM As String, ByRef strSITEN As String, ByRef strTEL As String) As Boolean
+            Dim drwMaster As DataRow = FncMaster_Row(strSQL, lngCD)
+            If drwMaster Is Nothing Then Return False
+            strNM = CStr(drwMaster(0))
+            strSITEN = CStr(drwMaster(1))
+            strTEL = CStr(drwMaster(2))
             Return True
         End Function
 

@@ -86,6 +86,20 @@ Public Class CsvTests
     End Sub
 
     <Fact>
+    Public Sub SavingUnderAnotherKindOfFileShowsMessage22()
+        Dim objProgram As New TestProgram
+        objProgram.Run(
+            Sub(frm As Frmプリント範囲)
+                frm.chk1_2.Checked = False
+                Using objDialogs As New Dialogs("予約.txt")
+                    frm.subFkey_Push(8)
+                End Using
+                Assert.Equal(TestProgram.Message(22), frm.CntFP.mcntFPstrMsg)
+            End Sub)
+        Assert.Empty(Directory.GetFiles(objProgram.WorkFolder, "予約*"))
+    End Sub
+
+    <Fact>
     Public Sub CancellingTheSaveDialogShowsMessage21()
         Dim objProgram As New TestProgram
         objProgram.Run(

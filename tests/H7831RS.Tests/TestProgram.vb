@@ -101,18 +101,19 @@ End Class
 
 ''' <summary>
 ''' Answers the program's message boxes with OK and its save dialogs with the given answers in
-''' turn (True saves under the offered name, False cancels), and notes what each one said.
+''' turn (True saves under the offered name, a name saves under that name, False cancels), and
+''' notes what each one said.
 ''' Made on the program's thread, while the range screen is shown.
 ''' </summary>
 Friend Class Dialogs
     Implements IDisposable
 
     Friend ReadOnly Seen As New List(Of String)
-    Private ReadOnly mqueSave As Queue(Of Boolean)
+    Private ReadOnly mqueSave As Queue(Of Object)
     Private WithEvents mtmrLook As New System.Windows.Forms.Timer With {.Interval = 100}
 
-    Friend Sub New(ByVal ParamArray blnSave() As Boolean)
-        mqueSave = New Queue(Of Boolean)(blnSave)
+    Friend Sub New(ByVal ParamArray objSave() As Object)
+        mqueSave = New Queue(Of Object)(objSave)
         mtmrLook.Start()
     End Sub
 
@@ -124,10 +125,19 @@ Friend Class Dialogs
                     frmOpen.AcceptButton.PerformClick()
                 Case "DialogForm"
                     Seen.Add(frmOpen.Text)
-                    If mqueSave.Dequeue() Then frmOpen.AcceptButton.PerformClick() Else frmOpen.CancelButton.PerformClick()
+                    Dim objAnswer As Object = mqueSave.Dequeue()
+                    If TypeOf objAnswer Is String Then
+                        FncControls(frmOpen).OfType(Of ComboBox).First(Function(cbo) cbo.DropDownStyle = ComboBoxStyle.DropDown).Text = CStr(objAnswer)
+                        objAnswer = True
+                    End If
+                    If CBool(objAnswer) Then frmOpen.AcceptButton.PerformClick() Else frmOpen.CancelButton.PerformClick()
             End Select
         Next
     End Sub
+
+    Private Shared Function FncControls(ByVal ctlParent As Control) As IEnumerable(Of Control)
+        Return ctlParent.Controls.Cast(Of Control).SelectMany(Function(ctl) {ctl}.Concat(FncControls(ctl)))
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         mtmrLook.Dispose()
