@@ -37,8 +37,15 @@ Namespace GrapeCity.ActiveReports.Viewer.Win
         Private mobjDocument As SectionDocument
 
         Public Sub New()
+            'キーは表示中のビューアに届く
+            SetStyle(ControlStyles.Selectable, True)
             Controls.Add(mpnlPages)
             Controls.Add(Toolbar.ToolStrip)
+        End Sub
+
+        Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+            MyBase.OnVisibleChanged(e)
+            If Visible Then Focus()
         End Sub
 
         Public Property Document As SectionDocument
