@@ -323,7 +323,7 @@ Namespace Global.Frmプリント範囲予約
 
         ''' <summary>添乗員の名称・電話番号。無ければ False。</summary>
         Public Function FncTenjyo_NT_Get(ByVal lngCD As Long, ByRef strNM As String, ByRef strTEL As String) As Boolean
-            Dim drwMaster As DataRow = FncMaster_Row("SELECT TENJYO_NM, TEL FROM TENJYO WHERE TENJYO = :CD", lngCD)
+            Dim drwMaster As DataRow = gobjCommDB.pfcMaster_Row("SELECT TENJYO_NM, TEL FROM TENJYO WHERE TENJYO = :CD", lngCD)
             If drwMaster Is Nothing Then Return False
             strNM = CStr(drwMaster("TENJYO_NM"))
             strTEL = CStr(drwMaster("TEL"))
@@ -332,7 +332,7 @@ Namespace Global.Frmプリント範囲予約
 
         ''' <summary>名称・支店名・電話番号の順に選ぶ SQL でマスターを引く。無ければ False。</summary>
         Private Function FncNST_Get(ByVal strSQL As String, ByVal lngCD As Long, ByRef strNM As String, ByRef strSITEN As String, ByRef strTEL As String) As Boolean
-            Dim drwMaster As DataRow = FncMaster_Row(strSQL, lngCD)
+            Dim drwMaster As DataRow = gobjCommDB.pfcMaster_Row(strSQL, lngCD)
             If drwMaster Is Nothing Then Return False
             strNM = CStr(drwMaster(0))
             strSITEN = CStr(drwMaster(1))
@@ -340,12 +340,6 @@ Namespace Global.Frmプリント範囲予約
             Return True
         End Function
 
-        ''' <summary>コード :CD で引いたマスターの行。無ければ Nothing。</summary>
-        Private Function FncMaster_Row(ByVal strSQL As String, ByVal lngCD As Long) As DataRow
-            Dim dtbMaster As DataTable = gobjCommDB.pfcSQL_Read(strSQL, New OracleParameter("CD", lngCD))
-            If dtbMaster.Rows.Count = 0 Then Return Nothing
-            Return dtbMaster.Rows(0)
-        End Function
 #End Region
 
     End Class

@@ -133,11 +133,18 @@ Namespace Global.clsCommDB
             Return dtbRead
         End Function
 
+        ''' <summary>コード :CD で引いたマスターの行。無ければ Nothing。</summary>
+        Public Function pfcMaster_Row(ByVal strSQL As String, ByVal lngCD As Long) As DataRow
+            Dim dtbMaster As DataTable = pfcSQL_Read(strSQL, New OracleParameter("CD", lngCD))
+            If dtbMaster.Rows.Count = 0 Then Return Nothing
+            Return dtbMaster.Rows(0)
+        End Function
+
         ''' <summary>コード :CD で引くマスターの名称（最初の列）。無ければ空。</summary>
         Public Function pfcName_Get(ByVal strSQL As String, ByVal lngCD As Long) As String
-            Dim dtbName As DataTable = pfcSQL_Read(strSQL, New OracleParameter("CD", lngCD))
-            If dtbName.Rows.Count = 0 Then Return ""
-            Return CStr(dtbName.Rows(0)(0))
+            Dim drwMaster As DataRow = pfcMaster_Row(strSQL, lngCD)
+            If drwMaster Is Nothing Then Return ""
+            Return CStr(drwMaster(0))
         End Function
 
         ''' <summary>保存ダイアログでＣＳＶ（ＰＤＦ）の書出し先を選ぶ。</summary>
