@@ -165,6 +165,12 @@ Namespace Global.clsCommDB
             End Try
         End Sub
 
+        ''' <summary>ＣＳＶの一項目。カンマ、引用符、改行を含む文字列は引用符で囲む（中の引用符は二つにする）。</summary>
+        Public Function pfcCSV_Item(ByVal strItem As String) As String
+            If strItem.IndexOfAny({","c, """"c, ControlChars.Cr, ControlChars.Lf}) < 0 Then Return strItem
+            Return """" & strItem.Replace("""", """""") & """"
+        End Function
+
         ''' <summary>選ばれたファイルに一行を Shift_JIS で書く。blnAppend が False なら新しいファイルにする。</summary>
         Public Function pfcCSV_Write_Item(ByVal strPGMID As String, ByVal blnAppend As Boolean, ByVal strLine As String) As Boolean
             Try

@@ -317,8 +317,9 @@ Partial Public Class mFrmH7831RS
             End With
         End If
 
-        ' Closes the reader that fncSQL_Read_Exec left open, whether or not a row was found.
-        drdMate.Close()
+        ' Closes the reader that fncSQL_Read_Exec left open, whether or not a row was found. When
+        ' the query failed before any reader was made, there is none to close.
+        If drdMate IsNot Nothing Then drdMate.Close()
 
     End Sub
     ''' <summary>
@@ -474,8 +475,9 @@ Partial Public Class mFrmH7831RS
             FncSQL_Read_DataTable_Exec = False
         End Try
 
-        ' IsClosed is checked so an already closed reader is not closed a second time.
-        If drdMate.IsClosed = False Then
+        ' IsClosed is checked so an already closed reader is not closed a second time; a query
+        ' that failed before any reader was made leaves none.
+        If drdMate IsNot Nothing AndAlso drdMate.IsClosed = False Then
             drdMate.Close()
         End If
 

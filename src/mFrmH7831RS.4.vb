@@ -418,11 +418,10 @@ Partial Public Class mFrmH7831RS
             intCnt = 0
 
             'INLineの開始
-            strSQL = strSQL & " AND A.STATUS IN ( 0"
-            ' The list opens with a literal 0 so that each selected value can be added as ",
-            ' value" and the list is never empty. With mintSTATUS_Free_MAX at 0 the clause is just
-            ' "IN ( 0)". Status 0 therefore always matches while this filter is on, whatever was
-            ' selected. Repeated values in an IN list do no harm.
+            strSQL = strSQL & " AND A.STATUS IN ( NULL"
+            ' The list opens with NULL so that each selected value can be added as ", value" and
+            ' the list is never empty. NULL matches no status, so only the selected statuses are
+            ' found, and none when nothing is selected. Repeated values in an IN list do no harm.
             For intCnt = 0 To mintSTATUS_Free_MAX - 1
                 strSQL = strSQL & ","
                 ' For a numeric value, "####0" writes plain digits with no group separator, and

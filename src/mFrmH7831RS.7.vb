@@ -219,46 +219,57 @@ Partial Public Class mFrmH7831RS
             '== チェックボタン指定
             '----------------------------------------
             If .gudtチェックボックス項目Data(1).mintFlag = 1 Then
-                ' Because this is an ElseIf chain, only the first checked box in the group sets
-                ' its flag. For example, with chk1_1 and chk1_2 both checked, only gblnChk1_Flag1
-                ' becomes True.
+                ' Each checked box in the group sets its own flag.
                 If .chk1_1.Checked Then
                     gblnChk1_Flag1 = True
-                ElseIf .chk1_2.Checked Then
+                End If
+                If .chk1_2.Checked Then
                     gblnChk1_Flag2 = True
-                ElseIf .chk1_3.Checked Then
+                End If
+                If .chk1_3.Checked Then
                     gblnChk1_Flag3 = True
-                ElseIf .chk1_4.Checked Then
+                End If
+                If .chk1_4.Checked Then
                     gblnChk1_Flag4 = True
-                ElseIf .chk1_5.Checked Then
+                End If
+                If .chk1_5.Checked Then
                     gblnChk1_Flag5 = True
-                ElseIf .chk1_6.Checked Then
+                End If
+                If .chk1_6.Checked Then
                     gblnChk1_Flag6 = True
-                ElseIf .chk1_7.Checked Then
+                End If
+                If .chk1_7.Checked Then
                     gblnChk1_Flag7 = True
-                ElseIf .chk1_8.Checked Then
+                End If
+                If .chk1_8.Checked Then
                     gblnChk1_Flag8 = True
                 End If
             End If
             '----------------------------------------
             If .gudtチェックボックス項目Data(2).mintFlag = 1 Then
-                ' Same ElseIf rule as group 1: only the lowest-numbered checked box in this group
-                ' sets its flag.
+                ' As in group 1, each checked box sets its own flag.
                 If .chk2_1.Checked Then
                     gblnChk2_Flag1 = True
-                ElseIf .chk2_2.Checked Then
+                End If
+                If .chk2_2.Checked Then
                     gblnChk2_Flag2 = True
-                ElseIf .chk2_3.Checked Then
+                End If
+                If .chk2_3.Checked Then
                     gblnChk2_Flag3 = True
-                ElseIf .chk2_4.Checked Then
+                End If
+                If .chk2_4.Checked Then
                     gblnChk2_Flag4 = True
-                ElseIf .chk2_5.Checked Then
+                End If
+                If .chk2_5.Checked Then
                     gblnChk2_Flag5 = True
-                ElseIf .chk2_6.Checked Then
+                End If
+                If .chk2_6.Checked Then
                     gblnChk2_Flag6 = True
-                ElseIf .chk2_7.Checked Then
+                End If
+                If .chk2_7.Checked Then
                     gblnChk2_Flag7 = True
-                ElseIf .chk2_8.Checked Then
+                End If
+                If .chk2_8.Checked Then
                     gblnChk2_Flag8 = True
                 End If
             End If

@@ -276,7 +276,7 @@ Partial Public Class mFrmH7831RS
                 ' the title line.
                 strData = ""
                 'データを編集する
-                strData = strData & gFncTenpo_NM_Get(CInt(dtrWk("TENPO"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(gFncTenpo_NM_Get(CInt(dtrWk("TENPO")))) & ","
 
                 ' The integer is split by digit position, not parsed as a date. 20010203 becomes
                 ' "2001/02/03" and 0 becomes "0000/00/00". SERS_DATE, SERE_DATE and HENKOU_D are
@@ -287,7 +287,7 @@ Partial Public Class mFrmH7831RS
                 ' field, and no thousands separators are added. SEQ, RYOKOU, TEHAI, SER_CODE and
                 ' TEN_CD go through CLng and accept values beyond Integer range.
                 strData = strData & Format(CLng(dtrWk("SEQ")), "#0") & ","
-                strData = strData & CStr(dtrWk("KUBN_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("KUBN_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("KUBN")), "") & ","
                 ' Integer division drops the last two digits before formatting. 93015 \ 100 = 930,
                 ' which is written as "09:30". RS_TIME_SUB and RE_TIME are cut the same way, so
@@ -296,17 +296,17 @@ Partial Public Class mFrmH7831RS
                 strData = strData & Format(CInt(dtrWk("BANGO")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("KYAKU")), "#0") & ","
 
-                strData = strData & CStr(dtrWk("RYOKOU_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("RYOKOU_NM"))) & ","
                 strData = strData & Format(CLng(dtrWk("RYOKOU")), "") & ","
 
-                strData = strData & CStr(dtrWk("KEN_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("KEN_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("KEN")), "") & ","
 
-                strData = strData & CStr(dtrWk("R_TANTO")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("R_TANTO"))) & ","
 
-                strData = strData & CStr(dtrWk("TEHAI_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TEHAI_NM"))) & ","
                 strData = strData & Format(CLng(dtrWk("TEHAI")), "") & ","
-                strData = strData & CStr(dtrWk("T_TANTO")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("T_TANTO"))) & ","
                 ' The field is written with a leading apostrophe, so its text is '123 rather than
                 ' the bare number. The CLng then CStr step drops leading zeros and rounds a
                 ' fractional value, so "00123" is written as '123.
@@ -315,43 +315,43 @@ Partial Public Class mFrmH7831RS
                 strData = strData & Format(CInt(dtrWk("SERS_DATE")), "0000/00/00") & ","
                 strData = strData & Format(CInt(dtrWk("SERE_DATE")), "0000/00/00") & ","
 
-                strData = strData & CStr(dtrWk("DANNAME1")) & ","
-                strData = strData & CStr(dtrWk("DANNAME2")) & ","
-                strData = strData & CStr(dtrWk("DANNAME3")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("DANNAME1"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("DANNAME2"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("DANNAME3"))) & ","
 
-                strData = strData & CStr(dtrWk("TEKI1_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TEKI1_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("TEKI1_CD")), "") & ","
-                strData = strData & CStr(dtrWk("TEKI1_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TEKI1_NM"))) & ","
 
-                strData = strData & CStr(dtrWk("TYPE_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TYPE_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("TYPE_CD")), "") & ","
-                strData = strData & CStr(dtrWk("PAT_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("PAT_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("PAT_CD")), "") & ","
-                strData = strData & CStr(dtrWk("SYOKU_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("SYOKU_CD_NM"))) & ","
 
-                strData = strData & CStr(dtrWk("ZEN_HOTEL_NM")) & ","
-                strData = strData & CStr(dtrWk("TOU_HOTEL_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("ZEN_HOTEL_NM"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TOU_HOTEL_NM"))) & ","
 
-                strData = strData & CStr(dtrWk("TEKI2_NM1")) & ","
-                strData = strData & CStr(dtrWk("TEKI2_NM2")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TEKI2_NM1"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TEKI2_NM2"))) & ","
 
-                strData = strData & CStr(dtrWk("KAIKEI_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("KAIKEI_CD_NM"))) & ","
 
-                strData = strData & CStr(dtrWk("STATUS_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("STATUS_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("STATUS")), "") & ","
 
-                strData = strData & CStr(dtrWk("KAIKEI_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("KAIKEI_NM"))) & ","
 
-                strData = strData & CStr(dtrWk("MEMO1")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("MEMO1"))) & ","
 
                 strData = strData & Format(CInt(dtrWk("RS_TIME_SUB")) \ 100, "00:00") & ","
                 strData = strData & Format(CInt(dtrWk("RE_TIME")) \ 100, "00:00") & ","
 
-                strData = strData & CStr(dtrWk("BIKOU")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("BIKOU"))) & ","
 
                 strData = strData & Format(CInt(dtrWk("KYA1_NIN")), "#0") & ","
 
-                strData = strData & CStr(dtrWk("KYA1_SYO_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("KYA1_SYO_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("KYA1_SYO_CD")), "") & ","
                 strData = strData & Format(CInt(dtrWk("KYA1_SYO_NIN")), "#0") & ","
                 ' Counts and amounts pass through CInt. A value above 2,147,483,647 raises
@@ -361,53 +361,53 @@ Partial Public Class mFrmH7831RS
                 strData = strData & Format(CInt(dtrWk("KYA1_MAI_KIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("KYA2_NIN")), "#0") & ","
 
-                strData = strData & CStr(dtrWk("KYA2_SYO_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("KYA2_SYO_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("KYA2_SYO_CD")), "") & ","
                 strData = strData & Format(CInt(dtrWk("KYA2_SYO_NIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("KYA2_SYO_KIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("KYA2_MAI_KIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("KYA3_NIN")), "#0") & ","
 
-                strData = strData & CStr(dtrWk("KYA3_SYO_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("KYA3_SYO_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("KYA3_SYO_CD")), "") & ","
                 strData = strData & Format(CInt(dtrWk("KYA3_SYO_NIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("KYA3_SYO_KIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("KYA3_MAI_KIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("TEN_NIN")), "#0") & ","
 
-                strData = strData & CStr(dtrWk("TEN_SYO_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TEN_SYO_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("TEN_SYO_CD")), "") & ","
                 strData = strData & Format(CInt(dtrWk("TEN_SYO_NIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("TEN_SYO_KIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("TEN_MAI_KIN")), "#0") & ","
 
                 strData = strData & Format(CInt(dtrWk("JYO_NIN")), "#0") & ","
-                strData = strData & CStr(dtrWk("JYO_SYO_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("JYO_SYO_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("JYO_SYO_CD")), "") & ","
                 strData = strData & Format(CInt(dtrWk("JYO_SYO_NIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("JYO_SYO_KIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("JYO_MAI_KIN")), "#0") & ","
 
                 strData = strData & Format(CInt(dtrWk("TA_NIN")), "#0") & ","
-                strData = strData & CStr(dtrWk("TA_SYO_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TA_SYO_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("TA_SYO_CD")), "") & ","
                 strData = strData & Format(CInt(dtrWk("TA_SYO_NIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("TA_SYO_KIN")), "#0") & ","
                 strData = strData & Format(CInt(dtrWk("TA_MAI_KIN")), "#0") & ","
 
-                strData = strData & CStr(dtrWk("T_MEMO1")) & ","
-                strData = strData & CStr(dtrWk("T_MEMO2")) & ","
-                strData = strData & CStr(dtrWk("T_MEMO3")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("T_MEMO1"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("T_MEMO2"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("T_MEMO3"))) & ","
 
-                strData = strData & CStr(dtrWk("BUS_CD_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("BUS_CD_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("BUS_DAI")), "#0") & ","
                 strData = strData & Format(CLng(dtrWk("TEN_CD")), "") & ","
-                strData = strData & CStr(dtrWk("TEN_CD_NM")) & ","
-                strData = strData & CStr(dtrWk("RENRAKU")) & ","
-                strData = strData & CStr(dtrWk("REN_TEL")) & ","
-                strData = strData & CStr(dtrWk("TANTO_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TEN_CD_NM"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("RENRAKU"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("REN_TEL"))) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("TANTO_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("TANTO")), "") & ","
-                strData = strData & CStr(dtrWk("SYUDAN_NM")) & ","
+                strData = strData & gobjCommDB.pfcCSV_Item(CStr(dtrWk("SYUDAN_NM"))) & ","
                 strData = strData & Format(CInt(dtrWk("SYUDAN")), "") & ","
                 strData = strData & Format(CInt(dtrWk("HENKOU_D")), "0000/00/00") & ","
                 ' Unlike the start and end times, HENKOU_T is not divided by 100, so all six

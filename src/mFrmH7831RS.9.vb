@@ -36,7 +36,7 @@ Partial Public Class mFrmH7831RS
                 strBuff = ""
                 ' The store code is converted with CInt before lookup, and the name from
                 ' gFncTenpo_NM_Get is written in place of the code.
-                strBuff = strBuff & gFncTenpo_NM_Get(CInt(drwM1.Item("TENPO"))) & ","
+                strBuff = strBuff & gobjCommDB.pfcCSV_Item(gFncTenpo_NM_Get(CInt(drwM1.Item("TENPO")))) & ","
                 ' SEQ uses CLng, so sequence numbers beyond the Int32 range are accepted here,
                 ' unlike the CInt columns. Format "#0" always prints at least one digit, so zero
                 ' is written as "0", not as an empty field.
@@ -152,12 +152,12 @@ Partial Public Class mFrmH7831RS
                 strBuff = strBuff & Format(CInt(drwM1.Item("KAI_KOPM")), "#0") & ","
                 strBuff = strBuff & "'" & CStr(CLng(drwM1.Item("KAI_KOPM_NO"))) & ","
                 strBuff = strBuff & Format(CInt(drwM1.Item("KAI_URIKAKE")), "#0") & ","
-                ' Free text here and in K_TANTO_NM, TEKI11 and TEKI12 is appended as CStr returns
-                ' it, with no quoting or escaping. The 208-field layout holds only while that text
-                ' has no commas or line breaks.
-                strBuff = strBuff & CStr(drwM1.Item("KAI_TEKIYOU")) & ","
+                ' Free text here and in K_TANTO_NM, TEKI11 and TEKI12 goes through pfcCSV_Item,
+                ' which quotes text holding commas, quotes or line breaks, so the 208-field layout
+                ' holds.
+                strBuff = strBuff & gobjCommDB.pfcCSV_Item(CStr(drwM1.Item("KAI_TEKIYOU"))) & ","
 
-                strBuff = strBuff & CStr(drwM1.Item("K_TANTO_NM")) & ","
+                strBuff = strBuff & gobjCommDB.pfcCSV_Item(CStr(drwM1.Item("K_TANTO_NM"))) & ","
                 ' The 24 flags follow the same group and slot order as the category blocks above,
                 ' one flag per slot, SYO1 through TA6.
                 strBuff = strBuff & Format(CInt(drwM1.Item("SYO1_FLG")), "#0") & ","
@@ -258,7 +258,7 @@ Partial Public Class mFrmH7831RS
                 strBuff = strBuff & Format(CInt(drwM1.Item("SEI_GEN")), "#0") & ","
                 strBuff = strBuff & Format(CInt(drwM1.Item("SEI_STMP")), "#0") & ","
                 strBuff = strBuff & Format(CInt(drwM1.Item("SEI_SOU")), "#0") & ","
-                strBuff = strBuff & CStr(drwM1.Item("TEKI11")) & ","
+                strBuff = strBuff & gobjCommDB.pfcCSV_Item(CStr(drwM1.Item("TEKI11"))) & ","
 
                 strBuff = strBuff & Format(CInt(drwM1.Item("TSOU_URI_KIN")), "#0") & ","
                 strBuff = strBuff & Format(CInt(drwM1.Item("TSOU_URI_RITU")), "#0") & ","
@@ -273,7 +273,7 @@ Partial Public Class mFrmH7831RS
                 strBuff = strBuff & Format(CInt(drwM1.Item("TSOU_NIN_STMP")), "#0") & ","
                 strBuff = strBuff & Format(CInt(drwM1.Item("TSOU_NIN_SOU")), "#0") & ","
 
-                strBuff = strBuff & CStr(drwM1.Item("TEKI12")) & ","
+                strBuff = strBuff & gobjCommDB.pfcCSV_Item(CStr(drwM1.Item("TEKI12"))) & ","
 
                 ' Each row is written as soon as it is built. When a write fails, earlier rows
                 ' have already gone to pfcCSV_Write_Item, and later rows are never attempted.

@@ -1,7 +1,7 @@
 -- Sample data for a start (stand-in database, see README): company 1 with its SYSTM row, two
 -- stores, staff, masters, statuses, and bookings of store 1 yesterday, today and tomorrow (dates
 -- are counted from the day the database is made). Booking 1002 has no billing rows; 1006 is
--- deleted; 1007 is a week ahead; 2001 belongs to store 2.
+-- deleted; 1007 is a week ahead; 2001 belongs to store 2. The notes of 1002 and 1003 hold commas.
 INSERT INTO SYSTM VALUES (1, 20, 4);
 INSERT INTO TENPO VALUES (1, '本店');
 INSERT INTO TENPO VALUES (2, '駅前店');
@@ -59,7 +59,7 @@ INSERT INTO YOYASUB (KAISYA, SEQ, SUBNO, RS_TIME, RE_TIME, BIKOU, KYA1_NIN, KYA1
     TEN_NIN, TEN_SYO_CD, TEN_SYO_NIN, TEN_SYO_KIN, BUS_CD, BUS_DAI, TEN_CD, RENRAKU, REN_TEL, TANTO, SYUDAN, HENKOU_D, HENKOU_T, MEMO1)
           SELECT 1, 1003, 1, 180000, 203000, '乾杯用の飲物あり', 40, 10, 40, 8000, 8000, 1, 20, 1, 1000, 1, 1, 7, '田中', '03-1111-2222', 1, 1, TODAY, 93015, '窓側' FROM DAYS
 UNION ALL SELECT 1, 1001, 1, 113000, 130000, '', 25, 10, 25, 5000, 5000, 2, 20, 2, 1000, 1, 2, 7, '田中', '03-1111-2222', 1, 1, TODAY, 101500, '' FROM DAYS
-UNION ALL SELECT 1, 1002, 1, 120000, 133000, '子供２名', 4, 30, 2, 1500, 1500, 0, 0, 0, 0, 0, 0, 0, '木村', '090-0000-1111', 2, 2, TODAY, 120000, '' FROM DAYS
+UNION ALL SELECT 1, 1002, 1, 120000, 133000, '子供２名,大人２名', 4, 30, 2, 1500, 1500, 0, 0, 0, 0, 0, 0, 0, '木村', '090-0000-1111', 2, 2, TODAY, 120000, '' FROM DAYS
 UNION ALL SELECT 1, 1004, 1, 120000, 130000, '', 30, 20, 30, 1000, 1000, 2, 20, 2, 1000, 1, 1, 0, '中村', '06-3333-4444', 2, 1, TODAY, 130000, '' FROM DAYS
 UNION ALL SELECT 1, 1005, 1, 190000, 210000, '', 12, 10, 12, 6000, 6000, 0, 0, 0, 0, 0, 0, 0, '田中', '03-1111-2222', 1, 1, YESTERDAY, 170000, '' FROM DAYS
 UNION ALL SELECT 1, 1006, 1, 120000, 130000, '', 10, 20, 10, 1000, 1000, 0, 0, 0, 0, 0, 0, 0, '', '', 1, 1, TODAY, 80000, '' FROM DAYS
@@ -75,7 +75,7 @@ INSERT INTO YKAIMAIN (KAISYA, SEQ, SUBNO, SYO1_CD, SYO1_NIN, SYO1_TAN, SYO1_KIN,
     (1, 2001, 1, 20, 20, 1000, 20000, 0, 0, 0, 0, 20000, 0, 2, 1);
 
 INSERT INTO YKAISUB (KAISYA, SEQ, SUBNO, SOU_URI_KIN, SOU_URI_RITU, SOU_URI_TESU, SEI_TESU, SEI_SOU, TEKI11, TEKI12) VALUES
-    (1, 1003, 1, 340000, 10, 34000, 34000, 306000, '請求書払い', ''),
+    (1, 1003, 1, 340000, 10, 34000, 34000, 306000, '請求書払い,月末締め', ''),
     (1, 1001, 1, 125000, 5, 6250, 6250, 118750, '', ''),
     (1, 1004, 1, 30000, 5, 1500, 1500, 28500, '', ''),
     (1, 1005, 1, 78000, 5, 3900, 3900, 74100, '', ''),

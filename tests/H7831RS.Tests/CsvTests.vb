@@ -19,6 +19,8 @@ Public Class CsvTests
                     Assert.Equal({"予約会計CSV出力ＣＳＶ書出し", "予約会計CSV出力ＣＳＶ書出し"}, objDialogs.Seen)
                 End Using
                 Assert.Equal(TestProgram.Message(27), frm.CntFP.mcntFPstrMsg)
+                'both ticked output types are noted
+                Assert.True(gblnChk1_Flag1 AndAlso gblnChk1_Flag2)
             End Sub)
 
         Dim strBooking() As String = objProgram.CsvLines("予約")
@@ -28,7 +30,7 @@ Public Class CsvTests
         Assert.Equal({"店舗", "利用日", "予約番号"}, strHeader.Take(3))
         Assert.Equal("変更時間", strHeader(92))
         'sorted by store, date and sequence: deleted 1006, next week's 1007 and store 2's 2001 are left out
-        Dim strRows()() As String = strBooking.Skip(3).Select(Function(l) l.Split(","c)).ToArray()
+        Dim strRows()() As String = strBooking.Skip(3).Select(AddressOf TestProgram.CsvFields).ToArray()
         Assert.Equal({"1005", "1001", "1002", "1003", "1004"}, strRows.Select(Function(r) r(2)))
         Assert.All(strRows, Sub(r) Assert.Equal(94, r.Length))
         Dim strRow1001() As String = strRows(1)
@@ -38,15 +40,18 @@ Public Class CsvTests
         Assert.Equal({"会席コース", "10"}, strRow1001.Skip(43).Take(2))
         Assert.Equal({"中央観光バス", "2", "7", "鈴木一郎"}, strRow1001.Skip(81).Take(4))
         Assert.Equal({"山田太郎", "1", "電話", "1", TestProgram.Day(0), "10:15:00", ""}, strRow1001.Skip(87))
+        'a note holding a comma stays one field
+        Assert.Equal({"備考", "子供２名,大人２名"}, {strHeader(41), strRows(2)(41)})
 
         Dim strAccount() As String = objProgram.CsvLines("会計")
         Assert.Equal(209, strAccount(2).Split(","c).Length)
-        Dim strAccRows()() As String = strAccount.Skip(3).Select(Function(l) l.Split(","c)).ToArray()
+        Dim strAccRows()() As String = strAccount.Skip(3).Select(AddressOf TestProgram.CsvFields).ToArray()
         Assert.All(strAccRows, Sub(r) Assert.Equal(209, r.Length))
         Assert.Equal({"本店", "1001", "10", "25", "5000", "125000"}, strAccRows(1).Take(6))
         'booking 1002 has no billing rows: its billing columns hold zeros
         Assert.Equal("1002", strAccRows(2)(1))
         Assert.All(strAccRows(2).Skip(2).Take(96), Sub(f) Assert.Equal("0", f))
+        Assert.Equal("請求書払い,月末締め", strAccRows(3)(194))
 
         Assert.Equal(objProgram.WorkFolder, TestProgram.ReadSettings().XmlCSV_WRITE_PATHLast)
     End Sub

@@ -1,4 +1,5 @@
 Imports Frmプリント範囲予約
+Imports Mono.Data.Sqlite
 
 Public Class InputTests
 
@@ -100,5 +101,13 @@ Public Class InputTests
                                                   frm.txtタイプTo.Text = "2"
                                               End Sub))
         Assert.Equal({"1005", "1001", "1003", "1004"}, Export(Sub(frm) frm.gFrmステータス選択.lstStatus.SetItemChecked(1, False)))
+        'status 0 is none of the selected statuses
+        Assert.Equal({"1005", "1002", "1003", "1004"}, Export(
+            Sub(frm)
+                Using cnn As New SqliteConnection(gobjCommDB.Xml初期設定.Xmlオラクル), cmd As New SqliteCommand("UPDATE YOYAMAIN SET STATUS = 0 WHERE SEQ = 1001", cnn)
+                    cnn.Open()
+                    cmd.ExecuteNonQuery()
+                End Using
+            End Sub))
     End Sub
 End Class

@@ -93,6 +93,13 @@ Friend Class TestProgram
         Return gobjCommDB.mstrMsg_1
     End Function
 
+    ''' <summary>The fields of a CSV line, a quoted field read as one.</summary>
+    Friend Shared Function CsvFields(ByVal strLine As String) As String()
+        Using objParser As New FileIO.TextFieldParser(New StringReader(strLine)) With {.Delimiters = {","}, .TrimWhiteSpace = False}
+            Return objParser.ReadFields()
+        End Using
+    End Function
+
     ''' <summary>The lines of a CSV file the program wrote, read as Shift_JIS.</summary>
     Friend Function CsvLines(ByVal strKind As String) As String()
         Return File.ReadAllLines(Path.Combine(WorkFolder, "予約会計CSV出力_H7831RS（" & strKind & "）.csv"), Text.Encoding.GetEncoding("Shift_JIS"))
