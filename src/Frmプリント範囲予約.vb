@@ -32,7 +32,7 @@ Namespace Global.Frmプリント範囲予約
     End Structure
 
     Public Structure udtCommandData
-        Public mstrConnand As String
+        Public mstrCommand As String
     End Structure
 
     ''' <summary>チェックボックス・ラジオボタンの枠と８つのボックス（Flag 1 で表示）。</summary>

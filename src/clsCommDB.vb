@@ -185,7 +185,7 @@ Namespace Global.clsCommDB
         End Function
 
         ''' <summary>次の文書管理連番（採番 999）を mintPrintSEQ_999 に取る。</summary>
-        Public Sub pfcGetRrinrSEQ_999()
+        Public Sub pfcGetPrintSEQ_999()
             Dim cmdSeq As New OracleCommand With {.Connection = mcnnMate, .CommandText = "UPDATE SAIBAN SET SEQ = SEQ + 1 WHERE SAIBAN_NO = :SAIBAN_NO"}
             cmdSeq.Parameters.Add(New OracleParameter("SAIBAN_NO", 999))
             cmdSeq.ExecuteNonQuery()

@@ -7,8 +7,8 @@ Partial Public Class mFrmH7831RS
     ''' earlier step succeeded.
     ''' </summary>
     Private Function Fncデーター取得() As Boolean
-        Dim wblnRINECHK As Boolean
-        wblnRINECHK = True
+        Dim wblnRtnCHK As Boolean
+        wblnRtnCHK = True
 
         ' These column names go straight into DataView.Sort, so each one must exist in gdtbMain or
         ' setting the sort throws.
@@ -51,22 +51,22 @@ Partial Public Class mFrmH7831RS
             '----------------------------------------
             gdtbMain.Clear()
 
-            If wblnRINECHK = True Then
+            If wblnRtnCHK = True Then
                 .CntFP.mcntFPintPbar(1) = 3
                 .CntFP.cntsubFP_Disp(6)
                 ' Refresh repaints the progress display before the load blocks the UI thread.
                 .CntFP.Refresh()
                 '----------------------------------------
                 wdtbTable.Clear()
-                wblnRINECHK = FncYOYAKU_Data_Get(wdtbTable)
+                wblnRtnCHK = FncYOYAKU_Data_Get(wdtbTable)
                 '----------------------------------------
-                If wblnRINECHK = True Then
-                    wblnRINECHK = FncdtbTable_To_dtbMain(wdtbTable)
+                If wblnRtnCHK = True Then
+                    wblnRtnCHK = FncdtbTable_To_dtbMain(wdtbTable)
                 End If
                 '----------------------------------------
             End If
 
-            If wblnRINECHK = True Then
+            If wblnRtnCHK = True Then
                 .CntFP.mcntFPintPbar(1) = 5
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.Refresh()
@@ -89,7 +89,7 @@ Partial Public Class mFrmH7831RS
             '----------------------------------------
             '進捗表示§２
             '========================================
-            If wblnRINECHK = True Then
+            If wblnRtnCHK = True Then
                 .CntFP.mcntFPintPbar(0) = 0
                 .CntFP.cntsubFP_Disp(6)
                 .CntFP.mcntFPstrMsg = ""
@@ -103,7 +103,7 @@ Partial Public Class mFrmH7831RS
                 ' Zero rows is treated as a failure. The user is told, focus returns to the first
                 ' store field, and progress is reset, so nothing is printed or exported.
                 If mdecRec_Cnt = 0 Then
-                    wblnRINECHK = False
+                    wblnRtnCHK = False
                     With gobjCommDB
                         If .FncGET_MSG(15, 15) = True Then
                             MsgBox(.mstrMsg_1)
@@ -117,7 +117,7 @@ Partial Public Class mFrmH7831RS
             End If
 
         End With
-        Fncデーター取得 = wblnRINECHK
+        Fncデーター取得 = wblnRtnCHK
 
     End Function
 

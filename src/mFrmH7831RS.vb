@@ -228,7 +228,7 @@ Partial Public Class mFrmH7831RS
     ''' The launcher window is small, disabled and kept out of the taskbar. The real work happens in
     ''' the range dialog opened here.
     ''' </summary>
-    Private Sub FrmH7831RS_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+    Private Sub mFrmH7831RS_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         '--------------
         '  初期設定
         '--------------

@@ -40,18 +40,18 @@ Public Class mFrmRptPrint
 
     End Sub
 
-    Private Sub mFrmRptPrint_get_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub mFrmRptPrint_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' The sequence is fetched before any branch so every log line carries the document
         ' serial. It is padded to eight digits, so 123 becomes "00000123".
         gobjCommDB.pfcGetSysdate()
-        gobjCommDB.pfcGetRrinrSEQ_999()
+        gobjCommDB.pfcGetPrintSEQ_999()
 
         Select Case gintPrintType
 
             Case Is = 1
                 'Create a new thread
-                Dim SimpleThread As New Threading.Thread(AddressOf Thread1)
+                Dim SimpleThread As New Threading.Thread(AddressOf subCreateRun_Thread)
                 SimpleThread.IsBackground = True
                 SimpleThread.SetApartmentState(Threading.ApartmentState.STA)
                 SimpleThread.Start()
@@ -106,7 +106,7 @@ Public Class mFrmRptPrint
         End Select
 
     End Sub
-    Private Sub Thread1()
+    Private Sub subCreateRun_Thread()
         Me.Viewer1.Invoke(New CreatereportDelegate(AddressOf subCreateRun))
     End Sub
     Private Sub subCreateRun()
@@ -114,7 +114,7 @@ Public Class mFrmRptPrint
         Viewer1.Document = Rpt.Document
         Rpt.Run(True)
     End Sub
-    Private Sub rptmFrmRptPrint_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub mFrmRptPrint_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 
         With Me
             .StartPosition = FormStartPosition.CenterScreen
