@@ -16,7 +16,6 @@ Partial Public Class mFrmH7831RS
 
         Dim ii As Integer
         Dim intIdx_End As Integer
-        Dim arrDat(1) As Object
         Dim drwM1 As DataRow
         Dim strBuff As String
 

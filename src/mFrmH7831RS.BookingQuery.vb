@@ -16,8 +16,6 @@ Partial Public Class mFrmH7831RS
         Const cFncNm As String = "FncYOYAKU_Data_Get"
 
         'ローカル変数
-        Dim blnRet As Boolean
-        blnRet = True
         Dim strSQL As String = ""
 
         'データテーブルの初期化
@@ -436,10 +434,7 @@ Partial Public Class mFrmH7831RS
         End If
 
         'SQL文の実行
-        blnRet = FncSQL_Read_DataTable_Exec(dtbTable, strSQL)
-
-        'データ取得結果
-        Return blnRet
+        Return FncSQL_Read_DataTable_Exec(dtbTable, strSQL)
 
     End Function
 End Class

@@ -255,7 +255,6 @@ Partial Public Class mFrmH7831RS
         Dim dtrWk As DataRow    '********添字変更
         Dim intRecCnt As Integer            'レコードカウンタ
         Dim intCnt As Integer               '
-        Dim strDataW(1) As Object           '
 
         ' The result starts True and is cleared only by a failed write. With an empty gdtbMain,
         ' intCnt is -1, the loop body never runs, and True is returned with no data rows written.

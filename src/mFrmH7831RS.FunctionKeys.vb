@@ -63,7 +63,6 @@ Partial Public Class mFrmH7831RS
     ''' </summary>
     Private Sub gFrmプリント範囲_Out(ByVal e As Integer)
 
-        Dim objRptPrint As New mFrmRptPrint
         With gFrmプリント範囲
 
             ' The progress counters and message are cleared before any key is handled, so a
@@ -117,7 +116,6 @@ Partial Public Class mFrmH7831RS
     ''' </summary>
     Private Function fnc実行条件チェック() As Boolean
 
-        Dim blnRETURN As Boolean = True
         With gFrmプリント範囲
             If .mblnERR_On = True Then
                 With gobjCommDB
@@ -126,11 +124,10 @@ Partial Public Class mFrmH7831RS
                     End If
                 End With
                 .CntFP.cntsubFP_Disp(5)
-                blnRETURN = False
-                Return blnRETURN
+                Return False
             End If
         End With
-        Return blnRETURN
+        Return True
     End Function
     Private Function subPDFFile_Out() As Integer
 
@@ -143,7 +140,6 @@ Partial Public Class mFrmH7831RS
             .pfcCSV_Write_Main()
             ' The PDF export in mFrmRptPrint writes to this same mstrCSV_Write_File_Name, so
             ' it must be set before that window opens for a PDF.
-            Dim strFilePath As String = .mstrCSV_Write_File_Name
             Dim intStatus As Integer = .mintCSV_Write_Status
             ' Each status shows its own message, and the status is returned unchanged for the
             ' caller to act on.

@@ -445,7 +445,6 @@ Partial Public Class mFrmH7831RS
         ' dialog, then write the title line, the header row and the items. Any dialog status other
         ' than 0 shows a message and stops before anything is written.
         Dim wblnRtnCHK As Boolean
-        Dim wstrFileName As String
         Dim wintRtn As Integer
 
 
@@ -465,7 +464,6 @@ Partial Public Class mFrmH7831RS
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         '----------------------------------------
         gobjCommDB.pfcCSV_Write_Main()
-        wstrFileName = gobjCommDB.mstrCSV_Write_File_Name
 
         wintRtn = gobjCommDB.mintCSV_Write_Status
 
@@ -535,7 +533,6 @@ Partial Public Class mFrmH7831RS
     ''' </summary>
     Private Sub sub会計ＣＳＶ書出処理()
         Dim wblnRtnCHK As Boolean
-        Dim wstrFileName As String
         Dim wintRtn As Integer
 
         '----------------------------------------
@@ -554,7 +551,6 @@ Partial Public Class mFrmH7831RS
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         '----------------------------------------
         gobjCommDB.pfcCSV_Write_Main()
-        wstrFileName = gobjCommDB.mstrCSV_Write_File_Name
 
         wintRtn = gobjCommDB.mintCSV_Write_Status
 

@@ -52,8 +52,6 @@ Partial Public Class mFrmH7831RS
 
         '取得した値より求める
 
-        Dim blnRtn As Boolean = True
-
         Dim intMaxRowCnt As Integer
         Dim intRowCnt As Integer
 
@@ -70,7 +68,7 @@ Partial Public Class mFrmH7831RS
         Next intRowCnt
 
         ' This is always True. An empty table skips the loop.
-        FncdtbTable_To_dtbMain = blnRtn
+        Return True
 
     End Function
 

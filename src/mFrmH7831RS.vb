@@ -281,7 +281,6 @@ Partial Public Class mFrmH7831RS
             .CntHP.mcntHP_NAME(6) = Format(gintIni端末, "####0")
             .CntHP.mcntHP_NAME(7) = "担当者:"
             .CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "####0")
-            .CntHP.mcntHP_NAME(8) = Format(glngIni担当者, "####0")
             ' The printer name is shown only when the definition gives a non-blank one.
             If Len(mXml画面定義.Xmlプリンター.Trim) > 0 Then
                 .CntHP.mcntHP_NAME(11) = mXml画面定義.Xmlプリンター

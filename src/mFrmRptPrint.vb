@@ -20,8 +20,7 @@ Public Class mFrmRptPrint
     ''' </summary>
     Private Sub mFrmRptPrint_Invalidated(ByVal sender As Object, ByVal e As System.Windows.Forms.InvalidateEventArgs) Handles Me.Invalidated
 
-        Dim objMain As cls画面.mcls画面 = gobj画面
-        With objMain
+        With gobj画面
             .Pint画面解像度 = gobjCommDB.Xml初期設定.Xml画面解像度
             .sub画面Check()
             Select Case .PintStartPosition
@@ -34,9 +33,8 @@ Public Class mFrmRptPrint
             Me.Size = New Size(.PintFrmWidth, .PintFrmHeight)
             Viewer1.Height = .PintVewHeight
             Viewer1.Width = .PintVewWidth
-            Viewer1.ReportViewer.Zoom = Convert.ToSingle((gobj画面.PdecZoom))
+            Viewer1.ReportViewer.Zoom = Convert.ToSingle(.PdecZoom)
         End With
-        objMain = Nothing
 
     End Sub
 
@@ -55,7 +53,7 @@ Public Class mFrmRptPrint
                 SimpleThread.IsBackground = True
                 SimpleThread.SetApartmentState(Threading.ApartmentState.STA)
                 SimpleThread.Start()
-                gobjCommDB.psbログ出力("mFrmRptPrint," & Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "プレビュー ,文書管理連番 :" & Format(gobjCommDB.mintPrintSEQ_999, "00000000") & ",担当者 : " & Format(gFrmプリント範囲.glngIni担当者, "####0"))
+                gobjCommDB.psbログ出力(mstrPGMID & "," & Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "プレビュー ,文書管理連番 :" & Format(gobjCommDB.mintPrintSEQ_999, "00000000") & ",担当者 : " & Format(gFrmプリント範囲.glngIni担当者, "####0"))
 
             Case Is = 2
                 Dim rpt As New RptH7831RS_Out
@@ -92,7 +90,7 @@ Public Class mFrmRptPrint
                     End If
                 End If
                 Me.Close()
-                gobjCommDB.psbログ出力("mFrmRptPrint," & Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "即印字 ,文書管理連番 :" & Format(gobjCommDB.mintPrintSEQ_999, "00000000") & ",担当者 : " & Format(gFrmプリント範囲.glngIni担当者, "####0"))
+                gobjCommDB.psbログ出力(mstrPGMID & "," & Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "即印字 ,文書管理連番 :" & Format(gobjCommDB.mintPrintSEQ_999, "00000000") & ",担当者 : " & Format(gFrmプリント範囲.glngIni担当者, "####0"))
 
             Case Is = 3
                 Dim rpt As New RptH7831RS_Out
@@ -102,7 +100,7 @@ Public Class mFrmRptPrint
                 rpt.Run()
                 PdfExport1.Export(rpt.Document, gobjCommDB.mstrCSV_Write_File_Name)
                 Me.Close()
-                gobjCommDB.psbログ出力("mFrmRptPrint," & Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ ,文書管理連番 :" & Format(gobjCommDB.mintPrintSEQ_999, "00000000") & ",担当者 : " & Format(gFrmプリント範囲.glngIni担当者, "####0"))
+                gobjCommDB.psbログ出力(mstrPGMID & "," & Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ ,文書管理連番 :" & Format(gobjCommDB.mintPrintSEQ_999, "00000000") & ",担当者 : " & Format(gFrmプリント範囲.glngIni担当者, "####0"))
         End Select
 
     End Sub
