@@ -107,9 +107,9 @@ Partial Public Class mFrmH7831RS
     End Sub
 #End Region
     ''' <summary>
-    ''' Runs when the launcher closes, normally after the range screen at 347 returns. A start that
-    ''' failed at 134 or 140 ends the process with End and never reaches here, so the staff settings
-    ''' are not saved then.
+    ''' Runs when the launcher closes, normally after the range screen returns. A start that
+    ''' failed at the settings or the database ends the process with End and never reaches here,
+    ''' so the staff settings are not saved then.
     ''' </summary>
     Private Sub mFrmH7831RS_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         '共通終了処理
@@ -118,9 +118,9 @@ Partial Public Class mFrmH7831RS
         gobjCommDB.Xml初期設定.Xml担当Level = Format(gintIni担当Level, "0")
         gobjCommDB.Xml初期設定.XmlCSV_WRITE_PATHLast = gstrIniCSV_WRITE_PATHLast
 
-        ' These values are set before psb共通終了 runs and before gobjCommDB is released at 122.
+        ' These values are set before psb共通終了 runs and before gobjCommDB is released below.
         gobjCommDB.psb共通終了()
-        ' Only a connection this form opened itself at 140 is closed; one that was already open is
+        ' Only a connection this form opened itself at Load is closed; one that was already open is
         ' left to its owner.
         If mblnDBOpen = True Then
             gobjCommDB.mcnnMate.Close()
