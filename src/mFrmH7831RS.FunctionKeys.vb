@@ -129,7 +129,7 @@ Partial Public Class mFrmH7831RS
         End With
         Return True
     End Function
-    Private Function subPDFFile_Out() As Integer
+    Private Function fncPDFFile_Out() As Integer
 
         With gobjCommDB
             .mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ書出し"

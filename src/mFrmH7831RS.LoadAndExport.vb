@@ -288,8 +288,8 @@ Partial Public Class mFrmH7831RS
     Public Sub gFrmプリント範囲_ShownGo()
         ' Today is held as an 8-digit yyyyMMdd integer. The "0000/00/00" format inserts slashes
         ' after the fourth and sixth digits.
-        Dim wlngDate As Integer
-        wlngDate = CInt(Format(Now(), "yyyyMMdd"))
+        Dim wintDate As Integer
+        wintDate = CInt(Format(Now(), "yyyyMMdd"))
         '----------------------------------------
         With gFrmプリント範囲
             '----------------------------------------
@@ -303,8 +303,8 @@ Partial Public Class mFrmH7831RS
             .CntHP.mcntHP_NAME(0) = gHeaderTitle
             .CntHP.mcntHP_Disp()
             '----------------------------------------
-            .txt日付From.Text = Format(wlngDate, "0000/00/00")
-            .txt日付To.Text = Format(wlngDate, "0000/00/00")
+            .txt日付From.Text = Format(wintDate, "0000/00/00")
+            .txt日付To.Text = Format(wintDate, "0000/00/00")
             '----------------------------------------
             gFrmプリント範囲.chk1_1.Checked = True
             gFrmプリント範囲.chk1_2.Checked = True
